@@ -19,7 +19,6 @@ namespace CYNOTEC.Framework
             if (formatting == null)
                 return string.Format("{0}", arg);
 
-            string f = null;
             DateTime date;
             int hours;
 
@@ -46,7 +45,7 @@ namespace CYNOTEC.Framework
                 return date.ToString(formatting.Substring(0, 1));
             }
             else if (arg is IFormattable)
-                return ((IFormattable)arg).ToString(f, formatProvider);
+                return ((IFormattable)arg).ToString(formatting, formatProvider);
             else
                 return arg.ToString();
         }
