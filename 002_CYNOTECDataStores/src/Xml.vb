@@ -52,8 +52,9 @@ Public Class Xml
 
             Dim filter As String = alert.Filter.Content
             ' The time is quoted so it becomes a literal in the Select expression, e.g. "_Date
-            ' > @LastAlerted" turns into "_Date > '...'".
-            Dim lastSent As String = "'" & CStr(alert.LastSent) & "'"
+            ' > @LastAlerted" turns into "_Date > '...'". It is written in the table's locale,
+            ' which Select reads it with.
+            Dim lastSent As String = "'" & alert.LastSent.ToString(storedData.Entries.Locale) & "'"
 
             filter = filter.Replace("@LastAlerted", lastSent)
 
@@ -66,8 +67,12 @@ Public Class Xml
 
             Return result
 
-        Finally
+        Catch
+            ' The result is the caller's once returned, so it is disposed only on failure.
             result.Dispose()
+            Throw
+
+        Finally
             storedData.Dispose()
 
         End Try

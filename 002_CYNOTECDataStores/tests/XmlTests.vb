@@ -43,6 +43,9 @@ Public Class XmlTests
         Dim alert As New Alert
         alert.Filter.Content = "Date > @LastAlerted"
         alert.LastSent = #12/15/2026#
+        ' The host's culture writes dates day first, but LastSent must still be read as 15 December.
+        Dim culture As Globalization.CultureInfo = Globalization.CultureInfo.CurrentCulture
+        Globalization.CultureInfo.CurrentCulture = New Globalization.CultureInfo("en-GB")
         Try
             store.CacheEntries(ThreeEntries())
 
@@ -52,6 +55,7 @@ Public Class XmlTests
             Assert.NotNull(result.Entries.FindBy_DatePathVersionAction(#12/15/2026 9:00:00 AM#, "docs/a.txt", 2, "Changed"))
             Assert.NotNull(result.Entries.FindBy_DatePathVersionAction(#12/15/2026 6:00:00 PM#, "docs/b.txt", 1, "Added"))
         Finally
+            Globalization.CultureInfo.CurrentCulture = culture
             File.Delete(store.DataStore("Path"))
         End Try
     End Sub
