@@ -38,7 +38,7 @@ namespace CYNOTEC.Framework
                 date = Convert.ToDateTime(arg);
                 // A 2:00 value with "t-3" becomes 23:00 on the previous day. AddHours throws
                 // ArgumentOutOfRangeException if the shift leaves the DateTime range.
-                date = date.AddHours((double)(hours));
+                date = date.AddHours(hours);
                 // Only the leading letter is used as a standard format, so the offset never
                 // reaches DateTime.ToString. No provider is passed, so the current culture
                 // applies.
