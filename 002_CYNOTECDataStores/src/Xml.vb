@@ -51,8 +51,8 @@ Public Class Xml
             storedData.ReadXml(Me.DataStore("Path"))
 
             Dim filter As String = alert.Filter.Content
-            ' The time is quoted so it becomes a literal in the Select expression, e.g. "_Date
-            ' > @LastAlerted" turns into "_Date > '...'". It is written in the table's locale,
+            ' The time is quoted so it becomes a literal in the Select expression, e.g. "Date >
+            ' @LastAlerted" turns into "Date > '...'". It is written in the table's locale,
             ' which Select reads it with.
             Dim lastSent As String = "'" & alert.LastSent.ToString(storedData.Entries.Locale) & "'"
 
